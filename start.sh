@@ -11,7 +11,7 @@ RUN=$ROOT/data/run-$WEB_PORT
 mkdir -p "$RUN" "$(dirname "$SQL_DB")"
 if [ "${SKIP_BUILD:-}" != 1 ]; then
   dotnet build src/App.vbproj -nologo -v q
-  dotnet build stubs/SqlServer -c Release -nologo -v q -o build/sqlserver
+  [ build/sqlserver/SqlServer.dll -nt stubs/SqlServer/SqlServer.vb ] || dotnet build stubs/SqlServer -c Release -nologo -v q -o build/sqlserver
 fi
 trap 'kill $(jobs -p) 2>/dev/null; exit 0' INT TERM EXIT
 dotnet build/sqlserver/SqlServer.dll "$SQL_PORT" "$SQL_DB" > "$RUN/sqlserver.log" 2>&1 &
