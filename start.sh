@@ -9,6 +9,9 @@ export SQL_PORT=${SQL_PORT:-14330} FCGI_PORT=${FCGI_PORT:-9000} WEB_PORT=${WEB_P
 export SQL_DB=${SQL_DB:-$ROOT/data/app.db} SQL_SCHEMA=$ROOT/src/App_Data/schema.sql MONO_IOMAP=all
 RUN=$ROOT/data/run-$WEB_PORT
 mkdir -p "$RUN" "$(dirname "$SQL_DB")"
+# The HTML editor of the memo fields (npm package ckeditor4, package.json), served at /admin/ckeditor/
+[ -f node_modules/ckeditor4/ckeditor.js ] || npm ci --no-audit --no-fund -s
+[ -e src/admin/ckeditor ] || ln -s ../../node_modules/ckeditor4 src/admin/ckeditor
 if [ "${SKIP_BUILD:-}" != 1 ]; then
   dotnet build src/App.vbproj -nologo -v q
   [ build/sqlserver/SqlServer.dll -nt stubs/SqlServer/SqlServer.vb ] || dotnet build stubs/SqlServer -c Release -nologo -v q -o build/sqlserver

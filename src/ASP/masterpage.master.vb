@@ -26,7 +26,7 @@ Namespace ASP
 
         Private Sub __Render(ByVal __w As System.Web.UI.HtmlTextWriter, ByVal parameterContainer As System.Web.UI.Control)
             __w.Write("<!DOCTYPE html>" & vbCrLf & "<html>" & vbCrLf & "<head>" & vbCrLf & "<meta http-equiv=""Content-Type"" content=""text/html; charset=utf-8"" />" & vbCrLf & "<title>Travel System Centralized</title>" & vbCrLf)
-            __w.Write("<script type=""text/javascript"" src=""js/ew.js""></script>" & vbCrLf & "</head>" & vbCrLf & "<body>" & vbCrLf & "<table class=""ewLayout"" cellspacing=""0""><tr>" & vbCrLf)
+            __w.Write("<script type=""text/javascript"" src=""ckeditor/ckeditor.js""></script>" & vbCrLf & "<script type=""text/javascript"" src=""js/ew.js""></script>" & vbCrLf & "</head>" & vbCrLf & "<body>" & vbCrLf & "<table class=""ewLayout"" cellspacing=""0""><tr>" & vbCrLf)
             If AspNetMaker9_Travel_System_Centralized.ew_Empty(gsExport) Then
                 __w.Write("<td class=""ewMenuColumn"" valign=""top"">" & vbCrLf)
                 parameterContainer.Controls(0).RenderControl(__w)
