@@ -299,6 +299,19 @@ Partial Public Class CompanyDictionaryadd
                     CompanyDictionary.CompanyID.CurrentValue = CompanyDictionary.CompanyID.SessionValue
                     CompanyDictionary.CompanyID.ViewValue = CompanyDictionary.CompanyID.CurrentValue
                     CompanyDictionary.CompanyID.ViewCustomAttributes = ""
+                Else
+                    ' Options {0: value, 1: caption} from the companies
+                    sSqlWrk = "SELECT [CompanyID], [CompanyName] FROM [dbo].[Company] ORDER BY [CompanyName]"
+                    drWrk = Conn.GetTempDataReader(sSqlWrk)
+                    alwrk = New ArrayList
+                    Do While drWrk.Read()
+                        odwrk = New System.Collections.Specialized.OrderedDictionary
+                        odwrk.Add("0", drWrk("CompanyID"))
+                        odwrk.Add("1", drWrk("CompanyName"))
+                        alwrk.Add(odwrk)
+                    Loop
+                    Conn.CloseTempDataReader()
+                    CompanyDictionary.CompanyID.EditValue = alwrk
                 End If
 
                 ' LanguageID

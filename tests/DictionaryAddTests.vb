@@ -12,15 +12,17 @@ Public Class DictionaryAddTests
     Public Sub CompanyDictionaryEntryIsAdded()
         Dim sLanguage As String = Unique("Lang")
         Dim iLanguageID As Integer = SiteClient.Insert("INSERT INTO [dbo].[Languages] ([LanguageName]) VALUES (@p0)", sLanguage)
+        Dim iCompanyID As Integer = SiteClient.Insert("INSERT INTO [dbo].[Company] ([CompanyName]) VALUES (@p0)", sLanguage & " Co")
         Dim client As New SiteClient
         client.Login()
         Dim html As String = client.GetPage("CompanyDictionaryadd.aspx")
         Assert.Matches("<option value=""" & iLanguageID & """>\s*" & sLanguage & "\s*</option>", html)
+        Assert.Matches("<option value=""" & iCompanyID & """>\s*" & sLanguage & " Co\s*</option>", html)
         Dim sName As String = Unique("Name")
         client.PostForm("CompanyDictionaryadd.aspx", New Dictionary(Of String, String) From {
-            {"a_add", "A"}, {"x_CompanyID", "5"}, {"x_LanguageID", iLanguageID.ToString()}, {"x_zName", sName}, {"x_Address", "1 Main St"}})
+            {"a_add", "A"}, {"x_CompanyID", iCompanyID.ToString()}, {"x_LanguageID", iLanguageID.ToString()}, {"x_zName", sName}, {"x_Address", "1 Main St"}})
         Assert.EndsWith("/admin/CompanyDictionarylist.aspx", client.LastUrl) ' list page is not in this site (404)
-        Assert.Equal(1, CInt(SiteClient.Scalar("SELECT COUNT(*) FROM [dbo].[CompanyDictionary] WHERE [Name] = @p0 AND [CompanyID] = 5 AND [LanguageID] = @p1 AND [Address] = '1 Main St'", sName, iLanguageID)))
+        Assert.Equal(1, CInt(SiteClient.Scalar("SELECT COUNT(*) FROM [dbo].[CompanyDictionary] WHERE [Name] = @p0 AND [CompanyID] = @p1 AND [LanguageID] = @p2 AND [Address] = '1 Main St'", sName, iCompanyID, iLanguageID)))
         Assert.Contains("<p class=""ewSuccessMessage"">Add succeeded</p>", client.GetPage("blankpage.aspx"))
     End Sub
 

@@ -145,6 +145,12 @@ CREATE TABLE [dbo].[CompanyFAQDictionary] (
 )
 GO
 
+CREATE TABLE [dbo].[Company] (
+    [CompanyID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
+    [CompanyName] NVARCHAR(255) NULL
+)
+GO
+
 CREATE TABLE [dbo].[CompanyDictionary] (
     [DictionaryID] INT IDENTITY(1,1) NOT NULL PRIMARY KEY,
     [CompanyID] INT NULL,
