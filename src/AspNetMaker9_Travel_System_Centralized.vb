@@ -436,9 +436,9 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             Return GetCommand(OpenConnection(m_Conn), Sql, Params).ExecuteReader()
         End Function
 
-        Public Function GetTempDataReader(ByVal Sql As String) As SqlDataReader
+        Public Function GetTempDataReader(ByVal Sql As String, Optional ByVal Params As OrderedDictionary = Nothing) As SqlDataReader
             CloseTempDataReader()
-            m_TempDataReader = GetCommand(OpenConnection(m_TempConn), Sql, Nothing).ExecuteReader()
+            m_TempDataReader = GetCommand(OpenConnection(m_TempConn), Sql, Params).ExecuteReader()
             Return m_TempDataReader
         End Function
 
