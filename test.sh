@@ -7,7 +7,7 @@ export SQL_PORT=${TEST_SQL_PORT:-14399} FCGI_PORT=${TEST_FCGI_PORT:-9099} WEB_PO
 export SQL_DB=$PWD/data/test.db SITE_URL=http://127.0.0.1:${TEST_WEB_PORT:-8099}/admin/
 dotnet build tests/Tests.vbproj -nologo -v q || exit 1
 [ build/sqlserver/SqlServer.dll -nt stubs/SqlServer/SqlServer.vb ] || dotnet build stubs/SqlServer -c Release -nologo -v q -o build/sqlserver || exit 1
-rm -f "$SQL_DB"
+mkdir -p data; rm -f "$SQL_DB"
 SKIP_BUILD=1 setsid ./start.sh > data/test-site.log 2>&1 &
 SITE=$!
 for i in $(seq 150); do curl -sf -o /dev/null "${SITE_URL}login.aspx" && break; sleep 0.2; done

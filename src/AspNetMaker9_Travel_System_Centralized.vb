@@ -8,6 +8,7 @@ Imports System.Text.RegularExpressions
 '
 Partial Public Class AspNetMaker9_Travel_System_Centralized
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
 
     ' Row types
     Public Const EW_ROWTYPE_VIEW As Integer = 1
