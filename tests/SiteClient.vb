@@ -15,8 +15,8 @@ Public Class SiteClient
         Return Send(WebRequest.Create(BaseUrl & path))
     End Function
 
-    ' POST a form as the browser would
-    Public Function PostForm(ByVal path As String, ByVal fields As IDictionary(Of String, String)) As String
+    ' POST a form as the browser would (a name may repeat, as key_m does)
+    Public Function PostForm(ByVal path As String, ByVal fields As IEnumerable(Of KeyValuePair(Of String, String))) As String
         Dim req As HttpWebRequest = WebRequest.Create(BaseUrl & path)
         req.Method = "POST"
         req.ContentType = "application/x-www-form-urlencoded"
