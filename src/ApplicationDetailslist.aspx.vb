@@ -17,13 +17,13 @@ Public Class ApplicationDetailslist
 
     Protected ReadOnly Property Profile() As System.Web.Profile.DefaultProfile
         Get
-            Return CType(CType(Me, System.Web.UI.Page).Context.Profile, System.Web.Profile.DefaultProfile)
+            Return CType(Context.Profile, System.Web.Profile.DefaultProfile)
         End Get
     End Property
 
     Protected ReadOnly Property ApplicationInstance() As System.Web.HttpApplication
         Get
-            Return CType(Me, System.Web.UI.Page).Context.ApplicationInstance
+            Return Context.ApplicationInstance
         End Get
     End Property
 
