@@ -497,10 +497,11 @@ Public Class ApplicationDetailslist
                 MasterTbl = Application.LoadRs(DbMasterFilter)
                 MasterRecordExists = (Not MasterTbl Is Nothing)
                 If (Not MasterRecordExists) Then
-                    ' A missing master row sends the user back to ReturnUrl with a NoRecord
-                    ' failure message. The one-argument Response.Redirect in Page_Terminate ends
-                    ' the request.
+                    ' A missing master row is dropped from the session and sends the user back
+                    ' to ReturnUrl with a NoRecord failure message. The one-argument
+                    ' Response.Redirect in Page_Terminate ends the request.
                     FailureMessage = Language.Phrase("NoRecord") ' Set no record found
+                    ApplicationDetails.CurrentMasterTable = "" ' Else ReturnUrl (this list) finds it again
                     Page_Terminate(ApplicationDetails.ReturnUrl) ' Return to caller
                 Else
                     MasterTbl.Read()
