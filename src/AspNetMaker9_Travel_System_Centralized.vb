@@ -8,6 +8,7 @@ Imports System.Text.RegularExpressions
 '
 Partial Public Class AspNetMaker9_Travel_System_Centralized
     Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState ' Every page reads the signed-in user from the session
 
     ' Row types
     Public Const EW_ROWTYPE_VIEW As Integer = 1
