@@ -614,19 +614,25 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             Return False
         End Function
 
+        ' Rights of the user's level on a table
+        Private Function GetPermission(ByVal Table As String) As Integer
+            If Not IsLoggedIn() Then Return 0
+            If IsAdmin Then Return EW_ALLOW_ALL
+            Dim Params As New OrderedDictionary
+            Params("UserLevelID") = CurrentUserLevelID
+            Params("TableName") = Table
+            Return ew_ConvertToInt(m_Page.Conn.ExecuteScalar("SELECT [Permission] FROM [dbo].[UserLevelPermissions] WHERE [UserLevelID] = @UserLevelID AND [TableName] = @TableName", Params))
+        End Function
+
         ' Load the rights of the user's level on a table
         Public Sub LoadCurrentUserLevel(ByVal Table As String)
-            If Not IsLoggedIn() Then
-                CurrentUserLevel = 0
-            ElseIf IsAdmin Then
-                CurrentUserLevel = EW_ALLOW_ALL
-            Else
-                Dim Params As New OrderedDictionary
-                Params("UserLevelID") = CurrentUserLevelID
-                Params("TableName") = Table
-                CurrentUserLevel = ew_ConvertToInt(m_Page.Conn.ExecuteScalar("SELECT [Permission] FROM [dbo].[UserLevelPermissions] WHERE [UserLevelID] = @UserLevelID AND [TableName] = @TableName", Params))
-            End If
+            CurrentUserLevel = GetPermission(Table)
         End Sub
+
+        ' Whether the user's level may list another table (links to detail lists)
+        Public Function AllowList(ByVal Table As String) As Boolean
+            Return (GetPermission(Table) And EW_ALLOW_LIST) = EW_ALLOW_LIST
+        End Function
 
         Public ReadOnly Property CanAdd() As Boolean
             Get
