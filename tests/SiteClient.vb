@@ -88,7 +88,7 @@ Public Class SiteClient
 
     ' A signed-in client whose user level has the given rights on a table
     Public Shared Function UserWithRights(ByVal table As String, ByVal permission As Integer) As SiteClient
-        Dim level As Integer = Convert.ToInt32(Scalar("SELECT MAX([UserLevelID]) FROM [dbo].[UserLevels]")) + 1
+        Dim level As Integer = New Random(Guid.NewGuid().GetHashCode()).Next(1, Integer.MaxValue) ' test classes run in parallel
         Execute("INSERT INTO [dbo].[UserLevels] ([UserLevelID], [UserLevelName]) VALUES (@p0, 'Test')", level)
         Execute("INSERT INTO [dbo].[UserLevelPermissions] ([UserLevelID], [TableName], [Permission]) VALUES (@p0, @p1, @p2)", level, table, permission)
         Dim name As String = "user" & Guid.NewGuid().ToString("N").Substring(0, 8)
