@@ -15,7 +15,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
     Public Const EW_ROWTYPE_ADD As Integer = 2
     Public Const EW_ROWTYPE_EDIT As Integer = 3
     Public Const EW_ROWTYPE_SEARCH As Integer = 4
-    Public Const EW_ROWTYPE_MASTER As Integer = 5
     Public Const EW_ROWTYPE_AGGREGATEINIT As Integer = 6
 
     ' Session key prefix and permission bits
@@ -554,18 +553,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public Function IsLoggedIn() As Boolean
             Return ew_SameStr(SessionValue("Status"), "login")
         End Function
-
-        Public ReadOnly Property CurrentUserName() As String
-            Get
-                Return Convert.ToString(SessionValue("UserName"))
-            End Get
-        End Property
-
-        Public ReadOnly Property CurrentUserID() As Object
-            Get
-                Return SessionValue("UserID")
-            End Get
-        End Property
 
         Public ReadOnly Property CurrentUserLevelID() As Integer
             Get

@@ -5,7 +5,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
 
     ' ADO field types that the table classes use
     Public Const EW_FIELD_INTEGER As Integer = 3
-    Public Const EW_FIELD_DOUBLE As Integer = 5
     Public Const EW_FIELD_BOOLEAN As Integer = 11
     Public Const EW_FIELD_DATETIME As Integer = 135
     Public Const EW_FIELD_STRING As Integer = 202
@@ -131,7 +130,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             If ew_Empty(value) Then Return DBNull.Value
             Select Case FldType
                 Case EW_FIELD_INTEGER : Return Convert.ToInt32(value)
-                Case EW_FIELD_DOUBLE : Return Convert.ToDouble(value)
                 Case EW_FIELD_BOOLEAN : Return ew_ConvertToBool(value)
                 Case EW_FIELD_DATETIME : Return Convert.ToDateTime(ew_UnformatDateTime(value, 5), System.Globalization.CultureInfo.InvariantCulture)
                 Case Else : Return Convert.ToString(value)
@@ -211,7 +209,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
         Public CurrentOrder As String = ""
         Public CurrentOrderType As String = ""
         Public SqlSelect As String
-        Public SqlWhere As String = ""
         Public SqlOrderBy As String = ""
 
         Public Sub New(ByVal APage As AspNetMakerPage, ByVal sTableName As String, ByVal sCaption As String)
@@ -288,7 +285,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
 
         Protected Function BuildSql(ByVal sWhere As String, ByVal sOrderBy As String) As String
             Dim sSql As String = SqlSelect
-            ew_AddFilter(sWhere, SqlWhere)
             If ew_NotEmpty(sWhere) Then sSql &= " WHERE " & sWhere
             If ew_NotEmpty(sOrderBy) Then sSql &= " ORDER BY " & sOrderBy
             Return sSql
