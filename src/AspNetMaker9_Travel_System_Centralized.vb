@@ -15,7 +15,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
     Public Const EW_ROWTYPE_ADD As Integer = 2
     Public Const EW_ROWTYPE_EDIT As Integer = 3
     Public Const EW_ROWTYPE_SEARCH As Integer = 4
-    Public Const EW_ROWTYPE_MASTER As Integer = 5
     Public Const EW_ROWTYPE_AGGREGATEINIT As Integer = 6
 
     ' Session key prefix and permission bits
@@ -437,9 +436,9 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             Return GetCommand(OpenConnection(m_Conn), Sql, Params).ExecuteReader()
         End Function
 
-        Public Function GetTempDataReader(ByVal Sql As String) As SqlDataReader
+        Public Function GetTempDataReader(ByVal Sql As String, Optional ByVal Params As OrderedDictionary = Nothing) As SqlDataReader
             CloseTempDataReader()
-            m_TempDataReader = GetCommand(OpenConnection(m_TempConn), Sql, Nothing).ExecuteReader()
+            m_TempDataReader = GetCommand(OpenConnection(m_TempConn), Sql, Params).ExecuteReader()
             Return m_TempDataReader
         End Function
 
@@ -555,18 +554,6 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             Return ew_SameStr(SessionValue("Status"), "login")
         End Function
 
-        Public ReadOnly Property CurrentUserName() As String
-            Get
-                Return Convert.ToString(SessionValue("UserName"))
-            End Get
-        End Property
-
-        Public ReadOnly Property CurrentUserID() As Object
-            Get
-                Return SessionValue("UserID")
-            End Get
-        End Property
-
         Public ReadOnly Property CurrentUserLevelID() As Integer
             Get
                 Return ew_ConvertToInt(SessionValue("UserLevel"))
@@ -614,19 +601,25 @@ Partial Public Class AspNetMaker9_Travel_System_Centralized
             Return False
         End Function
 
+        ' Rights of the user's level on a table
+        Private Function GetPermission(ByVal Table As String) As Integer
+            If Not IsLoggedIn() Then Return 0
+            If IsAdmin Then Return EW_ALLOW_ALL
+            Dim Params As New OrderedDictionary
+            Params("UserLevelID") = CurrentUserLevelID
+            Params("TableName") = Table
+            Return ew_ConvertToInt(m_Page.Conn.ExecuteScalar("SELECT [Permission] FROM [dbo].[UserLevelPermissions] WHERE [UserLevelID] = @UserLevelID AND [TableName] = @TableName", Params))
+        End Function
+
         ' Load the rights of the user's level on a table
         Public Sub LoadCurrentUserLevel(ByVal Table As String)
-            If Not IsLoggedIn() Then
-                CurrentUserLevel = 0
-            ElseIf IsAdmin Then
-                CurrentUserLevel = EW_ALLOW_ALL
-            Else
-                Dim Params As New OrderedDictionary
-                Params("UserLevelID") = CurrentUserLevelID
-                Params("TableName") = Table
-                CurrentUserLevel = ew_ConvertToInt(m_Page.Conn.ExecuteScalar("SELECT [Permission] FROM [dbo].[UserLevelPermissions] WHERE [UserLevelID] = @UserLevelID AND [TableName] = @TableName", Params))
-            End If
+            CurrentUserLevel = GetPermission(Table)
         End Sub
+
+        ' Whether the user's level may list another table (links to detail lists)
+        Public Function AllowList(ByVal Table As String) As Boolean
+            Return (GetPermission(Table) And EW_ALLOW_LIST) = EW_ALLOW_LIST
+        End Function
 
         Public ReadOnly Property CanAdd() As Boolean
             Get

@@ -15,8 +15,8 @@ Public Class SiteClient
         Return Send(WebRequest.Create(BaseUrl & path))
     End Function
 
-    ' POST a form as the browser would
-    Public Function PostForm(ByVal path As String, ByVal fields As IDictionary(Of String, String)) As String
+    ' POST a form as the browser would (a name may repeat, as key_m does)
+    Public Function PostForm(ByVal path As String, ByVal fields As IEnumerable(Of KeyValuePair(Of String, String))) As String
         Dim req As HttpWebRequest = WebRequest.Create(BaseUrl & path)
         req.Method = "POST"
         req.ContentType = "application/x-www-form-urlencoded"
@@ -88,7 +88,7 @@ Public Class SiteClient
 
     ' A signed-in client whose user level has the given rights on a table
     Public Shared Function UserWithRights(ByVal table As String, ByVal permission As Integer) As SiteClient
-        Dim level As Integer = Convert.ToInt32(Scalar("SELECT MAX([UserLevelID]) FROM [dbo].[UserLevels]")) + 1
+        Dim level As Integer = New Random(Guid.NewGuid().GetHashCode()).Next(1, Integer.MaxValue) ' test classes run in parallel
         Execute("INSERT INTO [dbo].[UserLevels] ([UserLevelID], [UserLevelName]) VALUES (@p0, 'Test')", level)
         Execute("INSERT INTO [dbo].[UserLevelPermissions] ([UserLevelID], [TableName], [Permission]) VALUES (@p0, @p1, @p2)", level, table, permission)
         Dim name As String = "user" & Guid.NewGuid().ToString("N").Substring(0, 8)
