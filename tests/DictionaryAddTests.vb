@@ -18,6 +18,7 @@ Public Class DictionaryAddTests
         Dim html As String = client.GetPage("CompanyDictionaryadd.aspx")
         Assert.Matches("<option value=""" & iLanguageID & """>\s*" & sLanguage & "\s*</option>", html)
         Assert.Matches("<option value=""" & iCompanyID & """>\s*" & sLanguage & " Co\s*</option>", html)
+        Assert.Contains("action=""CompanyDictionaryadd.aspx"" method=""post""", html)
         Dim sName As String = Unique("Name")
         client.PostForm("CompanyDictionaryadd.aspx", New Dictionary(Of String, String) From {
             {"a_add", "A"}, {"x_CompanyID", iCompanyID.ToString()}, {"x_LanguageID", iLanguageID.ToString()}, {"x_zName", sName}, {"x_Address", "1 Main St"}})
@@ -43,7 +44,10 @@ Public Class DictionaryAddTests
     Public Sub FAQDictionaryEntryIsAdded()
         Dim client As New SiteClient
         client.Login()
-        Assert.Matches("<option value=""2"">\s*Arabic\s*</option>", client.GetPage("CompanyFAQDictionaryadd.aspx"))
+        Dim html As String = client.GetPage("CompanyFAQDictionaryadd.aspx")
+        Assert.Matches("<option value=""2"">\s*Arabic\s*</option>", html)
+        Assert.Contains("action=""CompanyFAQDictionaryadd.aspx"" method=""post""", html) ' the page's form, posting a_add = A
+        Assert.Contains("<input type=""hidden"" name=""a_add"" id=""a_add"" value=""A"">", html)
         Dim sQuestion As String = Unique("Question")
         client.PostForm("CompanyFAQDictionaryadd.aspx", New Dictionary(Of String, String) From {
             {"a_add", "A"}, {"x_FAQID", "3"}, {"x_LanguageID", "2"}, {"x_Question", sQuestion}, {"x_Answer", "<p>Yes</p>"}})
