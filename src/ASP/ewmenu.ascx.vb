@@ -10,8 +10,9 @@ Namespace ASP
 
         Private Sub __Render(ByVal __w As System.Web.UI.HtmlTextWriter, ByVal parameterContainer As System.Web.UI.Control)
             __w.Write("<ul class=""ewMenu"">" & vbCrLf)
-            For Each sPage As String In New String() {"blankpage", "UserTypeadd", "TransportCompanyadd", "BookingClientsadd", "CompanyDictionaryadd", "CompanyFAQDictionaryadd", "ApplicationDetailslist"}
-                __w.Write("<li><a href=""" & sPage & ".aspx"">" & sPage & "</a></li>" & vbCrLf)
+            Dim arItems(,) As String = {{"blankpage.aspx", "Home"}, {"UserTypeadd.aspx", "Add User Type"}, {"TransportCompanyadd.aspx", "Add Transport Company"}, {"BookingClientsadd.aspx", "Add Booking Client"}, {"CompanyDictionaryadd.aspx", "Add Company Dictionary Entry"}, {"CompanyFAQDictionaryadd.aspx", "Add FAQ Dictionary Entry"}, {"ApplicationDetailslist.aspx", "Application Details"}}
+            For i As Integer = 0 To arItems.GetUpperBound(0)
+                __w.Write("<li><a href=""" & arItems(i, 0) & """>" & arItems(i, 1) & "</a></li>" & vbCrLf)
             Next
             __w.Write("</ul>" & vbCrLf)
         End Sub
