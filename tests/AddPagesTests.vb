@@ -33,6 +33,10 @@ Public Class AddPagesTests
         Assert.EndsWith("/admin/UserTypelist.aspx", client.LastUrl)
         Assert.Equal(7, Convert.ToInt32(SiteClient.Scalar("SELECT [Sort] FROM [dbo].[UserType] WHERE [UserTypeName] = @p0 AND [Show] = 1", name)))
         Assert.Contains("<p class=""ewSuccessMessage"">Add succeeded</p>", client.GetPage("blankpage.aspx"))
+        ' The No option posts "0": the type is stored hidden
+        name = Unique("Type ")
+        client.PostForm("UserTypeadd.aspx", New Dictionary(Of String, String) From {{"a_add", "A"}, {"x_UserTypeName", name}, {"x_Sort", "8"}, {"x_Show", "0"}})
+        Assert.Equal(1, Convert.ToInt32(SiteClient.Scalar("SELECT COUNT(*) FROM [dbo].[UserType] WHERE [UserTypeName] = @p0 AND [Show] = 0", name)))
     End Sub
 
     <Fact>
@@ -40,7 +44,7 @@ Public Class AddPagesTests
         Dim client As SiteClient = Admin()
         Assert.Contains("name=""x_Date_Edit""", OpenForm(client, "TransportCompanyadd.aspx"))
         Dim name As String = Unique("Bus ")
-        client.PostForm("TransportCompanyadd.aspx", New Dictionary(Of String, String) From {{"a_add", "A"}, {"x_TransportCompanyName", name}, {"x_Sort", "3"}, {"x_UserID_Add", "1"}, {"x_Date_Add", "2024/05/06"}, {"x_UserID_Edit", ""}, {"x_Date_Edit", ""}})
+        client.PostForm("TransportCompanyadd.aspx", New Dictionary(Of String, String) From {{"a_add", "A"}, {"x_TransportCompanyName", name}, {"x_Sort", "3"}, {"x_UserID_Add", "1"}, {"x_Date_Add", "2024/05/06"}, {"x_UserID_Edit", ""}, {"x_Date_Edit", ""}, {"x_Show", "0"}})
         Assert.EndsWith("/admin/TransportCompanylist.aspx", client.LastUrl)
         Assert.Equal(New DateTime(2024, 5, 6), Convert.ToDateTime(SiteClient.Scalar("SELECT [Date_Add] FROM [dbo].[TransportCompany] WHERE [TransportCompanyName] = @p0 AND [Sort] = 3 AND [UserID_Add] = 1 AND [Show] = 0", name)))
     End Sub

@@ -22,7 +22,7 @@ Public Class EditPagesTests
         Dim html As String = client.GetPage("CompanyVideosTypeedit.aspx?TypeID=" & id)
         Assert.Contains("value=""" & sName & """", html)
         Assert.Contains("name=""x_Show"" id=""x_Show"" value=""1"" checked=""checked""", html)
-        client.PostForm("CompanyVideosTypeedit.aspx", New Dictionary(Of String, String) From {{"a_edit", "U"}, {"x_TypeID", id}, {"x_TypeName", sName & " new"}, {"x_Sort", "12"}})
+        client.PostForm("CompanyVideosTypeedit.aspx", New Dictionary(Of String, String) From {{"a_edit", "U"}, {"x_TypeID", id}, {"x_TypeName", sName & " new"}, {"x_Sort", "12"}, {"x_Show", "0"}})
         Assert.EndsWith("/admin/CompanyVideosTypelist.aspx", client.LastUrl)
         Assert.Contains("<p class=""ewSuccessMessage"">Update succeeded</p>", client.GetPage("blankpage.aspx"))
         Assert.Equal(sName & " new", SiteClient.Scalar("SELECT [TypeName] FROM [dbo].[CompanyVideosType] WHERE [TypeID] = @p0", id))
