@@ -400,7 +400,7 @@ Partial Public Class CompanyVideosTypeedit
                 CompanyVideosType.Sort.SetDbValue(RsNew, CompanyVideosType.Sort.CurrentValue, System.DBNull.Value, CompanyVideosType.Sort.ReadOnly)
 
                 ' Show
-                CompanyVideosType.Show.SetDbValue(RsNew, If(ew_ConvertToBool(CompanyVideosType.Show.CurrentValue), True, False), System.DBNull.Value, CompanyVideosType.Show.ReadOnly)
+                CompanyVideosType.Show.SetDbValue(RsNew, ew_ConvertToBool(CompanyVideosType.Show.CurrentValue), System.DBNull.Value, CompanyVideosType.Show.ReadOnly)
             Catch ex As Exception
                 FailureMessage = ex.Message
                 Return False

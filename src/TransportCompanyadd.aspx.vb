@@ -809,7 +809,7 @@ Partial Public Class TransportCompanyadd
                 TransportCompany.Sort.SetDbValue(row, TransportCompany.Sort.CurrentValue, System.DBNull.Value, False)
 
                 ' Show
-                TransportCompany.Show.SetDbValue(row, If(ew_ConvertToBool(TransportCompany.Show.CurrentValue), True, False), System.DBNull.Value, False)
+                TransportCompany.Show.SetDbValue(row, ew_ConvertToBool(TransportCompany.Show.CurrentValue), System.DBNull.Value, False)
 
                 ' UserID_Add
                 TransportCompany.UserID_Add.SetDbValue(row, TransportCompany.UserID_Add.CurrentValue, System.DBNull.Value, False)

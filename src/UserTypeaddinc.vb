@@ -599,7 +599,7 @@ Public Class cUserType_add
             UserType.Sort.SetDbValue(rsnew, UserType.Sort.CurrentValue, System.DBNull.Value, False)
 
             ' Field Show
-            UserType.Show.SetDbValue(rsnew, If(ew_ConvertToBool(UserType.Show.CurrentValue), True, False), System.DBNull.Value, False)
+            UserType.Show.SetDbValue(rsnew, ew_ConvertToBool(UserType.Show.CurrentValue), System.DBNull.Value, False)
         Catch ex As Exception
             ' An exception while building the new row becomes the failure message, and nothing is
             ' inserted.
