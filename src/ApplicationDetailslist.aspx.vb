@@ -902,7 +902,7 @@ Public Class ApplicationDetailslist
             ApplicationDetails.Row_Rendering()
 
             ' Lookups and display values are filled only for view rows (RowType 1).
-            If (ApplicationDetails.RowType = 1) Then ' View row
+            If (ApplicationDetails.RowType = EW_ROWTYPE_VIEW) Then ' View row
 
                 ' ApplicationID
                 If ew_NotEmpty(ApplicationDetails.ApplicationID.CurrentValue) Then
@@ -1086,7 +1086,7 @@ Public Class ApplicationDetailslist
             End If
 
             ' Call Row Rendered event
-            If ApplicationDetails.RowType <> 6 Then
+            If ApplicationDetails.RowType <> EW_ROWTYPE_AGGREGATEINIT Then
                 ApplicationDetails.Row_Rendered()
             End If
         End Sub

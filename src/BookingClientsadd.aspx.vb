@@ -369,7 +369,7 @@ Partial Public Class BookingClientsadd
             End Select
 
             ' Render row based on row type
-            BookingClients.RowType = 2 ' Render add type
+            BookingClients.RowType = EW_ROWTYPE_ADD ' Render add type
 
             ' Render row
             BookingClients.ResetAttrs()
@@ -492,7 +492,7 @@ Partial Public Class BookingClientsadd
             ' Call Row Rendering event
             BookingClients.Row_Rendering()
 
-            If (BookingClients.RowType = 1) Then ' View row
+            If (BookingClients.RowType = EW_ROWTYPE_VIEW) Then ' View row
 
                 ' ClientMail
                 BookingClients.ClientMail.ViewValue = BookingClients.ClientMail.CurrentValue
@@ -510,7 +510,7 @@ Partial Public Class BookingClientsadd
                     BookingClients.ClientMail.HrefValue = ""
                 End If
                 BookingClients.ClientMail.TooltipValue = ""
-            ElseIf (BookingClients.RowType = 2) Then ' Add row
+            ElseIf (BookingClients.RowType = EW_ROWTYPE_ADD) Then ' Add row
 
                 ' ClientMail
                 BookingClients.ClientMail.EditCustomAttributes = ""
@@ -527,12 +527,12 @@ Partial Public Class BookingClientsadd
                     BookingClients.ClientMail.HrefValue = ""
                 End If
             End If
-            If (BookingClients.RowType = 2 OrElse BookingClients.RowType = 3 OrElse BookingClients.RowType = 4) Then ' Add / Edit / Search row
+            If (BookingClients.RowType = EW_ROWTYPE_ADD OrElse BookingClients.RowType = EW_ROWTYPE_EDIT OrElse BookingClients.RowType = EW_ROWTYPE_SEARCH) Then ' Add / Edit / Search row
                 BookingClients.SetupFieldTitles()
             End If
 
             ' Call Row Rendered event
-            If (BookingClients.RowType <> 6) Then
+            If (BookingClients.RowType <> EW_ROWTYPE_AGGREGATEINIT) Then
                 BookingClients.Row_Rendered()
             End If
         End Sub

@@ -344,7 +344,7 @@ Public Class cUserType_add
         End Select
 
         ' Render row
-        UserType.RowType = 2 ' Render add type
+        UserType.RowType = EW_ROWTYPE_ADD ' Render add type
         UserType.ResetAttrs()
         RenderRow()
     End Sub
@@ -471,7 +471,7 @@ Public Class cUserType_add
 
         ' Render view codes
 
-        If UserType.RowType = 1 Then ' View row
+        If UserType.RowType = EW_ROWTYPE_VIEW Then ' View row
 
             ' UserTypeID
             UserType.UserTypeID.ViewValue = UserType.UserTypeID.CurrentValue
@@ -510,7 +510,7 @@ Public Class cUserType_add
             UserType.Show.HrefValue = ""
             UserType.Show.TooltipValue = ""
 
-        ElseIf UserType.RowType = 2 Then ' Add row
+        ElseIf UserType.RowType = EW_ROWTYPE_ADD Then ' Add row
 
             ' UserTypeName
             UserType.UserTypeName.EditCustomAttributes = ""
@@ -546,13 +546,13 @@ Public Class cUserType_add
             ' Show
             UserType.Show.HrefValue = ""
         End If
-        ' Field titles are set up only for add and edit row types (2, 3, 4).
-        If UserType.RowType = 2 OrElse UserType.RowType = 3 OrElse UserType.RowType = 4 Then ' Add / Edit row
+        ' Field titles are set up only for the add, edit and search row types.
+        If UserType.RowType = EW_ROWTYPE_ADD OrElse UserType.RowType = EW_ROWTYPE_EDIT OrElse UserType.RowType = EW_ROWTYPE_SEARCH Then ' Add / Edit row
             UserType.SetupFieldTitles()
         End If
 
         ' Row Rendered event
-        If UserType.RowType <> 6 Then ' Skip Batch Edit
+        If UserType.RowType <> EW_ROWTYPE_AGGREGATEINIT Then ' Not for the aggregate row
             UserType.Row_Rendered()
         End If
     End Sub

@@ -451,7 +451,7 @@ Namespace ASP
                 End If
 
                 ' Initialize aggregate
-                ApplicationDetails.RowType = 6
+                ApplicationDetails.RowType = EW_ROWTYPE_AGGREGATEINIT
                 ApplicationDetails.ResetAttrs()
                 ApplicationDetails_list.RenderRow()
                 ApplicationDetails_list.RowCnt = 0
@@ -470,7 +470,7 @@ Namespace ASP
                         Else
                             ApplicationDetails_list.LoadRowValues(ApplicationDetails_list.Recordset) ' Load row values
                         End If
-                        ApplicationDetails.RowType = 1 ' Render view
+                        ApplicationDetails.RowType = EW_ROWTYPE_VIEW ' Render view
 
                         ' Set up row attributes
                         ew_SetAttr(ApplicationDetails.RowAttrs, New String(,) { _

@@ -103,7 +103,7 @@ Namespace ASP
                 ' Attributes are reset on every row so that styling from the previous row does not
                 ' carry over.
                 CompanyTermsDictionary.ResetAttrs()
-                CompanyTermsDictionary.RowType = 1
+                CompanyTermsDictionary.RowType = EW_ROWTYPE_VIEW
                 ' Row values must be loaded before RenderRow, which builds the view values and
                 ' attributes written below.
                 CompanyTermsDictionary_delete.LoadRowValues(CompanyTermsDictionary_delete.Recordset)
