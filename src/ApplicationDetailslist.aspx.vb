@@ -91,7 +91,7 @@ Public Class ApplicationDetailslist
         Public RecCnt As Integer
         Public EditRowCnt As Integer
         Public RowCnt As Integer
-        Public x__Priv As Integer
+        Public Priv As Integer
         Public RowIndex As Object
         Public KeyCount As Integer = 0
         Public Recordset As SqlDataReader
@@ -373,8 +373,6 @@ Public Class ApplicationDetailslist
             gsExport = ApplicationDetails.Export ' Get export parameter, used in header
             gsExportFile = ApplicationDetails.TableVar ' Get export file, used in header
 
-            ' Charset
-            Dim sCharset As String = IIf(ew_NotEmpty("utf-8"), ";charset=utf-8", "")
             ' Only a positive gridaddcnt changes GridAddRowCount. Zero or negative values keep the
             ' table's setting.
             Dim intGridAddRowCount As Integer = ew_ConvertToInt(ew_Get("gridaddcnt"))
@@ -434,10 +432,8 @@ Public Class ApplicationDetailslist
             DisplayRecs = 20
             RecRange = 10
             RecCnt = 0
-            Dim MasterTbl As SqlDataReader
+            Dim drMaster As SqlDataReader
             Dim sFilter As String
-            Dim sSrchAdvanced As String = ""
-            Dim sSrchBasic As String = ""
             sFilter = ""
 
             ' Set up master detail parameters
@@ -494,8 +490,8 @@ Public Class ApplicationDetailslist
                 ApplicationDetails.CurrentMasterTable = "Application") Then
                 ' Reached only outside add mode, with a master filter set and Application as the
                 ' current master table.
-                MasterTbl = Application.LoadRs(DbMasterFilter)
-                MasterRecordExists = (Not MasterTbl Is Nothing)
+                drMaster = Application.LoadRs(DbMasterFilter)
+                MasterRecordExists = (Not drMaster Is Nothing)
                 If (Not MasterRecordExists) Then
                     ' A missing master row is dropped from the session and sends the user back
                     ' to ReturnUrl with a NoRecord failure message. The one-argument
@@ -504,13 +500,13 @@ Public Class ApplicationDetailslist
                     ApplicationDetails.CurrentMasterTable = "" ' Else ReturnUrl (this list) finds it again
                     Page_Terminate(ApplicationDetails.ReturnUrl) ' Return to caller
                 Else
-                    MasterTbl.Read()
-                    Application.LoadListRowValues(MasterTbl)
+                    drMaster.Read()
+                    Application.LoadListRowValues(drMaster)
                     ' RowType 5 marks this as the master row for RenderListRow.
                     Application.RowType = 5 ' Master row
                     Application.RenderListRow()
-                    MasterTbl.Close()
-                    MasterTbl.Dispose()
+                    drMaster.Close()
+                    drMaster.Dispose()
                 End If
             End If
 
