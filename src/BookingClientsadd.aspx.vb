@@ -57,7 +57,7 @@ Partial Public Class BookingClientsadd
                 ew_Session("Travel_System_Centralized_Message") = sMsg
             End Set
             Get
-                Return CStr(ew_Session("Travel_System_Centralized_Message"))
+                Return ew_Session("Travel_System_Centralized_Message")
             End Get
         End Property
 
@@ -68,7 +68,7 @@ Partial Public Class BookingClientsadd
                 ew_Session("Travel_System_Centralized_Failure_Message") = sMsg
             End Set
             Get
-                Return CStr(ew_Session("Travel_System_Centralized_Failure_Message"))
+                Return ew_Session("Travel_System_Centralized_Failure_Message")
             End Get
         End Property
 
@@ -79,7 +79,7 @@ Partial Public Class BookingClientsadd
                 ew_Session("Travel_System_Centralized_Success_Message") = sMsg
             End Set
             Get
-                Return CStr(ew_Session("Travel_System_Centralized_Success_Message"))
+                Return ew_Session("Travel_System_Centralized_Success_Message")
             End Get
         End Property
 
@@ -92,16 +92,16 @@ Partial Public Class BookingClientsadd
                 ew_Write("<p class=""ewMessage"">" & sMsg & "</p>")
                 ew_Session("Travel_System_Centralized_Message") = "" ' Clear message
             End If
-            Dim SuccessMessage As String = Me.SuccessMessage
-            Message_Showing(SuccessMessage, "success")
-            If ew_NotEmpty(SuccessMessage) Then
-                ew_Write("<p class=""ewSuccessMessage"">" & SuccessMessage & "</p>")
+            Dim sSuccessMessage As String = SuccessMessage
+            Message_Showing(sSuccessMessage, "success")
+            If ew_NotEmpty(sSuccessMessage) Then
+                ew_Write("<p class=""ewSuccessMessage"">" & sSuccessMessage & "</p>")
                 ew_Session("Travel_System_Centralized_Success_Message") = "" ' Clear message
             End If
-            Dim FailureMessage As String = Me.FailureMessage
-            Message_Showing(FailureMessage, "failure")
-            If ew_NotEmpty(FailureMessage) Then
-                ew_Write("<p class=""ewErrorMessage"">" & FailureMessage & "</p>")
+            Dim sErrorMessage As String = FailureMessage
+            Message_Showing(sErrorMessage, "failure")
+            If ew_NotEmpty(sErrorMessage) Then
+                ew_Write("<p class=""ewErrorMessage"">" & sErrorMessage & "</p>")
                 ew_Session("Travel_System_Centralized_Failure_Message") = "" ' Clear message
             End If
         End Sub
@@ -123,9 +123,9 @@ Partial Public Class BookingClientsadd
         End Sub
 
         Public Sub ShowPageFooter()
-            Dim PageFooter As String = Me.PageFooter
-            Page_DataRendered(PageFooter)
-            If ew_NotEmpty(PageFooter) Then ew_Write("<p class=""aspnetmaker"">" & PageFooter & "</p>")
+            Dim sFooter As String = PageFooter
+            Page_DataRendered(sFooter)
+            If ew_NotEmpty(sFooter) Then ew_Write("<p class=""aspnetmaker"">" & sFooter & "</p>")
         End Sub
 
         ' -----------------------------------------------------------------------------
@@ -378,14 +378,14 @@ Partial Public Class BookingClientsadd
 
         ' Get upload files
         Sub GetUploadFiles()
-            Dim bValidateOnly As Boolean
+            Dim bConfirmPage As Boolean
             ' The form index is set to 0 to read a_confirm and then put back, so the caller's
             ' current row does not change.
             Dim oldIndex As Integer = ObjForm.Index ' Save form index
             ObjForm.Index = 0
 
             ' Get upload data
-            bValidateOnly = ew_NotEmpty(ObjForm.GetValue("a_confirm"))
+            bConfirmPage = ew_NotEmpty(ObjForm.GetValue("a_confirm"))
             ObjForm.Index = oldIndex ' Restore form index
         End Sub
 
@@ -565,8 +565,6 @@ Partial Public Class BookingClientsadd
             Dim RsNew As System.Collections.Specialized.OrderedDictionary
             Dim bAdded As Boolean = False
             Dim insertRow As Boolean
-            Dim sFilter As String = ""
-            Dim rs As System.Data.SqlClient.SqlDataReader = Nothing
 
             ' Get new record
             RsNew = New System.Collections.Specialized.OrderedDictionary

@@ -438,12 +438,12 @@ Partial Public Class TransportCompanyadd
             Dim confirmPage As Boolean
             ' The form index is saved and restored, so reading a_confirm from row 0 does not
             ' change which row later reads use.
-            Dim sKeyIndexRowCnt As Integer = ObjForm.Index
+            Dim oldIndex As Integer = ObjForm.Index
 
             ' Get upload data
             ObjForm.Index = 0
             confirmPage = ew_NotEmpty(ObjForm.GetValue("a_confirm"))
-            ObjForm.Index = sKeyIndexRowCnt
+            ObjForm.Index = oldIndex
         End Sub
 
         ' Load default values
