@@ -25,8 +25,8 @@ Partial Public Class UserTypeadd
     Protected Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs)
         ' Dispose calls Page_Terminate with an empty URL, so on unload it closes the connection
         ' and tables without redirecting.
-        If TypeOf UserType_add Is IDisposable Then
-            DirectCast(UserType_add, IDisposable).Dispose()
+        If UserType_add IsNot Nothing Then
+            UserType_add.Dispose()
         End If
     End Sub
 End Class

@@ -564,7 +564,7 @@ Public Class cUserType_add
         gsFormError = ""
 
         ' Sort must pass ew_CheckInteger, otherwise its error text is appended to gsFormError.
-        If Not ew_CheckInteger(CStr(UserType.Sort.FormValue)) Then
+        If Not ew_CheckInteger(UserType.Sort.FormValue) Then
             ew_AddMessage(gsFormError, UserType.Sort.FldErrMsg)
         End If
 
