@@ -33,7 +33,7 @@ CompanyFAQDictionary_add.ShowPageHeader()
 CompanyFAQDictionary_add.ShowMessage()
 %>
 <form name="CompanyFAQDictionary_add" id="CompanyFAQDictionary_add" action="CompanyFAQDictionaryadd.aspx" method="post" enctype="multipart/form-data" onsubmit="return CompanyFAQDictionary_add.Validate();">
-<input type="hidden" name="formname" id="formname" value="CompanyFAQDictionary_add">
+<input type="hidden" name="a_add" id="a_add" value="A">
 <table cellspacing="0" class="ewGrid"><tr><td>
 <table id="tbl_CompanyFAQDictionaryadd" cellspacing="0" class="ewTable ewTableSeparate">
 <% If ew_NotEmpty(CompanyFAQDictionary.FAQID.SessionValue) Then%>

@@ -1,9 +1,15 @@
-<%@ Page Language="vb" MasterPageFile="masterpage.master" AutoEventWireup="false" CodeFile="Main_Sliderview.aspx.vb" Inherits="Main_Sliderview" %>
+<%@ Page Language="vb" MasterPageFile="masterpage.master" CodeFile="Main_Sliderview.aspx.vb" Inherits="Main_Sliderview" %>
 <asp:Content ContentPlaceHolderID="Content" runat="server">
 <% If ew_Empty(Main_Slider.Export) Then %>
-<% WriteJavaScriptFile("js/ewvalidator.js", 74, ew_ClientValidate(True)) %>
+<script language="JavaScript" type="text/javascript">
+<!--
+
+// Page object
+var Main_Slider_view = new ew_Form("Main_Slider_view");
 Main_Slider_view.ValidateRequired = true; // uses JavaScript validation
-<% WriteJavaScriptBlock("fMain_Sliderview=fMain_Slidervars.CreateForm(""fMain_Sliderview"")", 74) %>
+
+//-->
+</script>
 <% End If %>
 <p class="aspnetmaker ewTitle"><%= Language.Phrase("View") & "&nbsp;" & Language.Phrase("TblTypeTABLE") & Main_Slider.TableCaption %>
 &nbsp;&nbsp;<% Main_Slider_view.ExportOptions.Render("body") %>
